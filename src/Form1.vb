@@ -155,14 +155,15 @@ Public Class Form1
             Me.Text = "  Данные загружены!"
             System.Threading.Thread.Sleep(1000)
 
+        Catch ex As System.Exception
+            MsgBox(ex.ToString)
+        Finally
             Me.Text = "  БEГУЩAЯ CTPOКA"
             btnLoadRunString.Enabled = True
             Button1.Enabled = True
             Button2.Enabled = True
             cmbPort.Enabled = True
             cmbSpeed.Enabled = True
-        Catch ex As System.Exception
-            MsgBox(ex.ToString)
         End Try
 
     End Sub
@@ -183,7 +184,7 @@ Public Class Form1
                 TextString += LineInput(1)
             Loop
             FileClose()
-            tbText.Text = TextString
+            tbText.Text = Mid(TextString, 1, tbText.MaxLength)
             tbText.Refresh()
         End If
 

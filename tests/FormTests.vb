@@ -28,6 +28,10 @@ Public Class FormTests
         IO.File.WriteAllText(file, "Бегущая" & vbLf & "строка" & vbLf & "LED 1" & vbLf)
         ClickAndAnswer("Button1", file)
         Assert.Equal("БегущаястрокаLED 1", OnForm(Function() Control("tbText").Text))
+        ' Longer than the box's cap: the box keeps the first 509 characters, all that a load sends.
+        IO.File.WriteAllText(file, New String("a"c, 509) & "bc")
+        ClickAndAnswer("Button1", file)
+        Assert.Equal(New String("a"c, 509), OnForm(Function() Control("tbText").Text))
     End Sub
 
     <Fact>
@@ -52,6 +56,15 @@ Public Class FormTests
     <Fact>
     Sub Load()
         Assert.Equal("S030003484921" & New String("0"c, 1012), LoadText("Hi!", 3, True))
+        AssertReady()
+        ' A port that failed to open: the load fails with a message, and the window is usable again.
+        OnForm(Sub() Control("cmbPort").Items.Add("/dev/ttyUSB9"))
+        AndAnswer(Sub() Control("cmbPort").SelectedItem = "/dev/ttyUSB9")
+        AndAnswer(Sub() Control("btnLoadRunString").PerformClick())
+        AssertReady()
+    End Sub
+
+    Private Sub AssertReady()
         Assert.Equal(Title, OnForm(Function() Form.Text))
         For Each name In {"btnLoadRunString", "Button1", "Button2", "cmbPort", "cmbSpeed"}
             Assert.True(OnForm(Function() Control(name).Enabled), name)

@@ -36,13 +36,18 @@ Module TheForm
 
     ' Clicks a button that opens a file dialog, types the path into the dialog and accepts it.
     Sub ClickAndAnswer(button As String, path As String)
-        Dim click = Form.BeginInvoke(Sub() Control(button).PerformClick())
+        AndAnswer(Sub() Control(button).PerformClick(), path)
+    End Sub
+
+    ' Runs a step on the window's thread and accepts each dialog or message box that it opens.
+    Sub AndAnswer(stepOnForm As Action, Optional path As String = Nothing)
+        Dim click = Form.BeginInvoke(stepOnForm)
         Do Until click.IsCompleted
             Thread.Sleep(300)
             OnForm(Sub()
                        Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot Form AndAlso f.AcceptButton IsNot Nothing)
                        If dialog Is Nothing Then Return
-                       dialog.Controls.OfType(Of ComboBox)().First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                       If path IsNot Nothing Then dialog.Controls.OfType(Of ComboBox)().First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = path
                        dialog.AcceptButton.PerformClick()
                    End Sub)
         Loop
