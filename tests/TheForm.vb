@@ -41,8 +41,8 @@ Module TheForm
 
     ' Runs a step on the window's thread and accepts each dialog or message box that it opens.
     Sub AndAnswer(stepOnForm As Action, Optional path As String = Nothing)
-        Dim click = Form.BeginInvoke(stepOnForm)
-        Do Until click.IsCompleted
+        Dim running = Form.BeginInvoke(stepOnForm)
+        Do Until running.IsCompleted
             Thread.Sleep(300)
             OnForm(Sub()
                        Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot Form AndAlso f.AcceptButton IsNot Nothing)
@@ -51,6 +51,6 @@ Module TheForm
                        dialog.AcceptButton.PerformClick()
                    End Sub)
         Loop
-        Form.EndInvoke(click)
+        Form.EndInvoke(running)
     End Sub
 End Module
