@@ -104,11 +104,10 @@ Public Class Form1
 
             ' Every load sends exactly 512 bytes: three header bytes, the text, then zero padding.
             ' This is why the text box is capped at 509 characters.
-            For c = 1 To 512 + 0
+            For c = 1 To 512
 
                 ' At c = 512 this gives 102, so the percentage is capped at 100.
                 c2 = c / 5
-                c2 = CInt(Int(c2))
                 If c2 > 100 Then c2 = 100
                 Me.Text = "  Идёт загрузка данных в строку......" & c2 & "%"
                 If c = 1 Then red = e1      '.................ВВОД ДЛИНЫ СТРОКИ. 1-й БАЙТ - Старший
@@ -171,7 +170,7 @@ Public Class Form1
 
     Private Sub cmbSpeed_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSpeed.SelectedIndexChanged
         ' The items "1" to "6" convert to byte values 1 to 6.
-        speed = cmbSpeed.SelectedItem()
+        speed = cmbSpeed.SelectedItem
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
