@@ -15,7 +15,7 @@ Public Class Form1
             ' The mutex stays owned for the whole process, so later launches find it taken.
             GC.KeepAlive(mMutex)
             InitializeComponent()
-            sPuthDirgc = System.Reflection.Assembly.GetExecutingAssembly().Location
+            sExePath = System.Reflection.Assembly.GetExecutingAssembly().Location
         End If
     End Sub
 
@@ -57,10 +57,10 @@ Public Class Form1
 
     End Sub
 
-    Dim sPuthDirgc As String
+    Dim sExePath As String
     Dim L As Integer
     Dim comportnum As Byte
-    Dim red, speed, e1, e2 As Byte
+    Dim outByte, speed, e1, e2 As Byte
     Dim c, c1, c2 As Integer
     Dim r, r1 As Integer
     Dim d As Integer
@@ -110,23 +110,23 @@ Public Class Form1
                 c2 = c / 5
                 If c2 > 100 Then c2 = 100
                 Me.Text = "  Идёт загрузка данных в строку......" & c2 & "%"
-                If c = 1 Then red = e1      '.................ВВОД ДЛИНЫ СТРОКИ. 1-й БАЙТ - Старший
-                If c = 2 Then red = e2      '.................ВВОД ДЛИНЫ СТРОКИ. 2-й БАЙТ - Младший
-                If c = 3 Then red = speed   '.................ВВОД СКОРОСТИ ТЕКСТА.
+                If c = 1 Then outByte = e1      '.................ВВОД ДЛИНЫ СТРОКИ. 1-й БАЙТ - Старший
+                If c = 2 Then outByte = e2      '.................ВВОД ДЛИНЫ СТРОКИ. 2-й БАЙТ - Младший
+                If c = 3 Then outByte = speed   '.................ВВОД СКОРОСТИ ТЕКСТА.
 
 
                 'ВВОД ЭЛЕМЕНТОВ СТРОКИ В ПУСТУЮ СТРОКУ ................................................................................
                 If c > 3 And c <= r1 Then
                     c1 = c - 3
                     Letter = Mid(TextString, c1, 1)
-                    red = Asc(Letter)
+                    outByte = Asc(Letter)
                 End If
-                If c > r1 Then red = 0
+                If c > r1 Then outByte = 0
 
                 ' Each byte goes out as two ASCII hex digits. For example, 200 gives a high nibble
                 ' of 12, so 12 Or 48 = 60, plus 7 = 67 ("C"), and a low nibble of 8, which gives
                 ' "8".
-                d = red And 240 'И с 1111 0000
+                d = outByte And 240 'И с 1111 0000
                 d = CInt(d / 16)    'Теперь в MCS51 тупо сдвинуть направо на 4
                 d = d Or 48         'Или с Hex 30 || это OR & "0"
 
@@ -137,7 +137,7 @@ Public Class Form1
                 serialPort.Write(Chr(d))  ' Отправляем старший 4-х битный символ в бинхекс
 
 
-                d = red And 15 'И с 0000 1111
+                d = outByte And 15 'И с 0000 1111
 
                 d = d Or 48         'Или с Hex 30 || это OR & "0"
 
